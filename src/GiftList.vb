@@ -25,7 +25,7 @@ Public Class GiftList
   ''' GiftItem.
   ''' </summary>
   <XmlIgnoreAttribute()> _
-  Public ReadOnly Property Items(ByVal index As Integer) As GiftItem
+  Public ReadOnly Property Item(ByVal index As Integer) As GiftItem
     Get
       Return CType(GiftAry.Item(index), GiftItem)
     End Get

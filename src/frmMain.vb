@@ -174,11 +174,11 @@ Public Class frmMain
                     If PanelNum <> 0 Then
                         btnPanels(PanelNum - 1).Text = DefaultString
                     Else
-                        ' Up to max+1 random slots are tried. Exit For leaves j <= max when a free
+                        ' Up to max+1 random enabled slots are tried. Exit For leaves j <= max when a free
                         ' slot was found. If every try lands on a taken panel, j ends at max+1 and
                         ' this gift gets no panel, so its default text is not shown.
                         For j = 0 To max
-                            k = rnd.Next(PanelInfo.Length)
+                            k = rnd.Next(Math.Min(.GiftCount, PanelInfo.Length))
                             If PanelInfo(k).GiftIndex = -1 Then Exit For
                         Next
 
@@ -586,7 +586,7 @@ Public Class frmMain
             Dim files() As String
             Dim i As Integer
             Dim rndFolder As MyRandom
-            Dim folder As String = My.Application.Info.DirectoryPath & "\WaitPicture"
+            Dim folder As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "WaitPicture")
             ' The folder is created first so GetFiles does not fail on a missing directory.
             If IO.Directory.Exists(folder) = False Then IO.Directory.CreateDirectory(folder)
 
@@ -978,7 +978,9 @@ Public Class frmMain
         ' until options finishes.
         Call GiftListMain.WriteXml(GiftListFile)
 
-        Me.ShowInTaskbar = False
+        ' Mono recreates the window for ShowInTaskbar and leaves the old panels' windows over the
+        ' board, so the taskbar button is hidden on Windows only.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Me.ShowInTaskbar = False
         Me.Enabled = False
 
         If frmOp.InitData Then
