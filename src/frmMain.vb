@@ -249,8 +249,11 @@ Public Class frmMain
                             ' layout. If the file is gone, the button keeps its previous image.
                             Dim FilePath As String = GiftListMain.Item(PanelInfo(idx).GiftIndex).ImageFile
                             If IO.File.Exists(FilePath) Then
-                                Dim img As Image = Image.FromFile(FilePath)
-                                .Image = New Bitmap(img, Scalling(img, New Size(.Width, .Height)))
+                                Using img As Image = Image.FromFile(FilePath)
+                                    Dim old As Image = .Image
+                                    .Image = New Bitmap(img, Scalling(img, New Size(.Width, .Height)))
+                                    If old IsNot Nothing Then old.Dispose()
+                                End Using
                             End If
                         End If
 
@@ -294,14 +297,18 @@ Public Class frmMain
         End If
 
         Dim s As SizeF
-        Do
-            s = btn.CreateGraphics.MeasureString(text, font)
-            If s.Width < btn.Width - 20 AndAlso s.Height < btn.Height - 20 Then Exit Do
+        Using g As Graphics = btn.CreateGraphics
+            Do
+                s = g.MeasureString(text, font)
+                If s.Width < btn.Width - 20 AndAlso s.Height < btn.Height - 20 Then Exit Do
 
-            If font.Size <= 0.5 Then Exit Do
+                If font.Size <= 0.5 Then Exit Do
 
-            font = New Font(font.Name, font.Size - 0.5F)
-        Loop
+                Dim smaller As New Font(font.Name, font.Size - 0.5F)
+                If font IsNot btn.Font Then font.Dispose()
+                font = smaller
+            Loop
+        End Using
 
         ' Text with several lines, or whose longest line was cut above, is left-aligned. A single
         ' short line is centred.
@@ -403,6 +410,7 @@ Public Class frmMain
         'イメージを描く
         Dim g As Graphics = pictGift.CreateGraphics
         g.Clear(pictGift.BackColor)
+        g.Dispose()
 
         ' The reveal starts from the button's own rectangle.
         pnlGift.Size = btn.Size
@@ -488,7 +496,7 @@ Public Class frmMain
 
         If AppSet.Sound Then
             Dim sound As String = AppSet.WaitSound
-            Dim lpszReturnString As New System.Text.StringBuilder(" ", 20)
+            Dim lpszReturnString As New System.Text.StringBuilder(20)
             mciSendString("open """ & sound & """", Nothing, 0, IntPtr.Zero)
             mciSendString("status """ & sound & """ length", lpszReturnString, lpszReturnString.Capacity, IntPtr.Zero)
             mciSendString("close """ & sound & """", Nothing, 0, IntPtr.Zero)
@@ -522,12 +530,14 @@ Public Class frmMain
         'イメージを描く
         Dim g As Graphics = pictGift.CreateGraphics
         g.Clear(pictGift.BackColor)
+        g.Dispose()
 
         pnlGift.Size = btn.Size
         pnlGift.Location = btn.Location
 
         '景品イメージの設定
         Me.GiftName = ""
+        If Me.GiftImage IsNot Nothing Then Me.GiftImage.Dispose()
         Me.GiftImage = Nothing
 
         If AppSet.Effect Then
@@ -695,7 +705,9 @@ Public Class frmMain
 
             If font.Size <= 0.1 Then Exit Do
 
-            font = New Font(font.Name, font.Size - 0.1F)
+            Dim smaller As New Font(font.Name, font.Size - 0.1F)
+            If font IsNot AppSet.GiftNameFont Then font.Dispose()
+            font = smaller
         Loop
 
         If oneLine Then
@@ -710,8 +722,12 @@ Public Class frmMain
         'フォントとサイズ、位置を指定してパスに文字列を追加する
         gp.AddString(Me.GiftName, font.FontFamily, CInt(font.Style), font.Size, r, fmt)
 
-        e.Graphics.FillPath(New SolidBrush(AppSet.GiftNameFontColor), gp)
-        e.Graphics.DrawPath(New Pen(Color_check(AppSet.GiftNameFontColor, Color.Black)), gp)
+        Using b As New SolidBrush(AppSet.GiftNameFontColor), p As New Pen(Color_check(AppSet.GiftNameFontColor, Color.Black))
+            e.Graphics.FillPath(b, gp)
+            e.Graphics.DrawPath(p, gp)
+        End Using
+        gp.Dispose()
+        If font IsNot AppSet.GiftNameFont Then font.Dispose()
     End Sub
 
     Private Sub pictGift_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictGift.Click
@@ -763,6 +779,7 @@ Public Class frmMain
     '景品イメージの設定
     Private Sub Image_Set(ByVal File As String)
         Try
+            If Me.GiftImage IsNot Nothing Then Me.GiftImage.Dispose()
             If IO.File.Exists(File) Then
                 Me.GiftImage = Image.FromFile(File)
                 Call Scalling(GiftImage)
@@ -964,8 +981,10 @@ Public Class frmMain
 
         'パネルリセット
         For Each btn As Button In btnPanels
-            ' The old buttons are taken off the board before Panel_Init builds and adds a new set.
+            ' The old buttons are taken off the board and disposed before Panel_Init builds and adds a
+            ' new set.
             Me.pnlMain.Controls.Remove(btn)
+            btn.Dispose()
         Next
         Call Panel_Init()
         ' Focus is put on a panel so the arrow and digit keys reach the panel handlers.
@@ -999,6 +1018,7 @@ Public Class frmMain
     Public Sub OptionChange()
         For Each btn As Button In btnPanels
             Me.pnlMain.Controls.Remove(btn)
+            btn.Dispose()
         Next
         Call Panel_Init()
         btnPanels(0).Focus()

@@ -71,18 +71,22 @@ Module mdlMain
             End If
 
         Catch ex As Exception
+            ' The earlier sound is already stopped, and its thread leaves the status alone.
+            playerStatus = 0
             MessageBox.Show(ex.Message, "再生エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
 
     Private Sub PlaySoundSync()
+        Dim p As System.Media.SoundPlayer = player
         Try
             playerStatus = 1
-            player.PlaySync()
-            playerStatus = 0
+            p.PlaySync()
+            ' A player stopped for a newer sound leaves the status to the newer one.
+            If p Is player Then playerStatus = 0
         Catch ex As Exception
-            playerStatus = 0
+            If p Is player Then playerStatus = 0
             MessageBox.Show(ex.Message, "再生エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -111,6 +115,7 @@ Module mdlMain
         Private Val() As Integer
         Private valCount As Integer
         Private Index As Integer
+        Private Shared r As New Random
 
         Public Sub New()
             Me.New(1)
@@ -132,7 +137,6 @@ Module mdlMain
             For i = 0 To lastVal
                 arr(i) = i
             Next
-            Dim r As New Random
             Dim len As Integer = lastVal + 1
             Dim n As Integer
             ' Picks without repeats: each chosen entry is removed by shifting the rest left, so

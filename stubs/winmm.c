@@ -4,7 +4,7 @@
  *   open "<file>"             remembers the file
  *   status "<file>" length    the play length in milliseconds, as text
  *   close "<file>"            forgets it
- * On any failure it returns non-zero and leaves an empty string. */
+ * On any failure it returns non-zero and writes nothing back. */
 #include <stdio.h>
 #include <string.h>
 #include <stdint.h>
@@ -55,11 +55,10 @@ static const char *quoted(const char *command, const char *word, char *name, siz
 
 int mciSendString(const char *command, char *returnString, int returnLength, void *hwndCallback)
 {
-    char name[sizeof opened];
+    char name[sizeof opened], text[24];
     const char *rest;
     long length;
     (void)hwndCallback;
-    if (returnString && returnLength > 0) returnString[0] = 0;
     if (!command) return 1;
     if ((rest = quoted(command, "open", name, sizeof name)) && !*rest) {
         FILE *f = fopen(name, "rb");
@@ -75,10 +74,8 @@ int mciSendString(const char *command, char *returnString, int returnLength, voi
     }
     if ((rest = quoted(command, "status", name, sizeof name)) && !strcmp(rest, " length")) {
         if (!*opened || strcmp(opened, name) || (length = wav_length(name)) < 0) return 1;
-        if (!returnString || snprintf(returnString, returnLength, "%ld", length) >= returnLength) {
-            if (returnString && returnLength > 0) returnString[0] = 0;
-            return 1;
-        }
+        if (!returnString || snprintf(text, sizeof text, "%ld", length) >= returnLength) return 1;
+        strcpy(returnString, text);
         return 0;
     }
     return 1;

@@ -23,10 +23,13 @@ Public Class Jobs
         Assert.True(f.pnlGift.Visible)
         Assert.Equal(f.pnlMain.Size, f.pnlGift.Size)
         Assert.NotNull(Panel(f, 1).Image)
+        Dim shown = CType(GetType(frmMain).GetField("GiftImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Image)
 
         f.pnlGift.Visible = False
         Panel(f, 2).PerformClick()
         Assert.Equal("Ball", Panel(f, 2).Text)
+        ' The previous gift's picture is released when the next gift is shown.
+        Assert.Throws(Of ArgumentException)(Function() shown.Width)
         f.pnlGift.Visible = False
         Panel(f, 2).PerformClick()
         Assert.True(f.pnlGift.Visible)
@@ -192,12 +195,16 @@ Public Class Jobs
 
     <Fact>
     Public Sub Resize_LaysThePanelsOutAgainAndRefitsTheCover()
-        Dim f = Start(2, 3, Gift("A"))
+        Dim f = Start(2, 3, Gift("A", Picture("a.png", 40, 40)))
         Dim before = Panel(f, 1).Width
         Panel(f, 1).PerformClick()
+        Dim thumbnail = Panel(f, 1).Image
         f.Size = New Size(f.Width + 300, f.Height + 100)
         Application.DoEvents()
         Assert.True(Panel(f, 1).Width > before)
+        ' The thumbnail is made again at the new size and the old one is released.
+        Assert.NotSame(thumbnail, Panel(f, 1).Image)
+        Assert.Throws(Of ArgumentException)(Function() thumbnail.Width)
         Assert.Equal(f.pnlMain.Size, f.pnlGift.Size)
     End Sub
 

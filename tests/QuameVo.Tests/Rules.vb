@@ -5,7 +5,7 @@ Public Class Rules
 
     <Fact>
     Public Sub Draw_FollowsDelayFixedPanelsAndDefaultTexts()
-        Dim f = Start(3, 3, Gift("Late", delay:=1), Gift("Fixed", panel:=3), Gift("Now"), Gift("Special", text:="Top"), Gift("Lost", panel:=99))
+        Dim f = Start(6, 6, Gift("Late", delay:=1), Gift("Fixed", panel:=3), Gift("Now"), Gift("Special", text:="Top"), Gift("Lost", panel:=99))
         ' A panel number outside the board falls back to the random draw.
         Assert.Equal(0, GiftListMain.Item(4).PanelNumber)
         Assert.Equal("3", Panel(f, 3).Text)
