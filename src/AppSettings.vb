@@ -60,7 +60,7 @@ Public Class AppSettings
     End Get
     Set(ByVal Value As FontStyle)
       If Not gnFont Is Nothing Then
-        gnFont = New Font(gnFont.Name, gnFont.Size, CType(Value, FontStyle))
+        gnFont = New Font(gnFont.Name, gnFont.Size, Value)
       Else
         gnFont = New Font("MS UI Gothic", 9, Value)
       End If

@@ -446,8 +446,8 @@ Public Class frmMain
         Else
             pnlGift.Top = 0
             pnlGift.Left = 0
-            pnlGift.Width = CInt(pnlMain.Width)
-            pnlGift.Height = CInt(pnlMain.Height)
+            pnlGift.Width = pnlMain.Width
+            pnlGift.Height = pnlMain.Height
 
             Call Scalling(GiftImage)
             Call Image_Paint()
@@ -557,8 +557,8 @@ Public Class frmMain
         Else
             pnlGift.Top = 0
             pnlGift.Left = 0
-            pnlGift.Width = CInt(pnlMain.Width)
-            pnlGift.Height = CInt(pnlMain.Height)
+            pnlGift.Width = pnlMain.Width
+            pnlGift.Height = pnlMain.Height
             pnlGift.Visible = True
         End If
 
@@ -834,12 +834,10 @@ Public Class frmMain
 
         If scaleX < scaleY Then
             '縦に合わせる
-            Dim s As New Size(CInt(img.Width / scaleY), CInt(img.Height / scaleY))
-            Return s
+            Return New Size(CInt(img.Width / scaleY), CInt(img.Height / scaleY))
         Else
             '横に合わせる
-            Dim s As New Size(CInt(img.Width / scaleX), CInt(img.Height / scaleX))
-            Return s
+            Return New Size(CInt(img.Width / scaleX), CInt(img.Height / scaleX))
         End If
     End Function
 
