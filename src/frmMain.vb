@@ -222,9 +222,9 @@ Public Class frmMain
             ' count, capped at half the row height. For example, w 152 and 20 panels give
             ' 152*0.5/2 = 38.
             Dim w_base As Single = CSng(w * 0.5 / btnPanels.Length.ToString.Length)
-            Dim position As Single = h * 0.5F
-            If position < w_base Then
-                w_base = position
+            Dim h_base As Single = h * 0.5F
+            If h_base < w_base Then
+                w_base = h_base
             End If
             If w_base < 0 Then w_base = 0.1F
 
@@ -274,9 +274,9 @@ Public Class frmMain
 
     'パネルの文字列に合わせてフォントを調整
     Private Sub FontSizeMente(ByVal text As String, ByRef font As Font, ByRef btn As Button)
-        Dim oneLine As Boolean = False
+        Dim multiLine As Boolean = False
         Dim line() As String = text.Split(vbLf)
-        If line.Length > 1 Then oneLine = True
+        If line.Length > 1 Then multiLine = True
 
         'いずれかの行をベースに調整
         Dim baseLen As Integer = 0
@@ -293,7 +293,7 @@ Public Class frmMain
         Dim i_len As Integer = AppSet.OneLineLength + 1
         If baseLen > i_len Then
             text = text.Substring(0, i_len)
-            oneLine = True
+            multiLine = True
         End If
 
         Dim s As SizeF
@@ -312,7 +312,7 @@ Public Class frmMain
 
         ' Text with several lines, or whose longest line was cut above, is left-aligned. A single
         ' short line is centred.
-        If oneLine Then
+        If multiLine Then
             btn.TextAlign = ContentAlignment.MiddleLeft
         Else
             btn.TextAlign = ContentAlignment.MiddleCenter
@@ -676,9 +676,9 @@ Public Class frmMain
         End If
         Dim r As New Rectangle(30, 30, pictGift.Width - 60, pictGift.Height - 60)
 
-        Dim oneLine As Boolean = False
+        Dim multiLine As Boolean = False
         Dim line() As String = Me.GiftName.Split(vbLf)
-        If line.Length > 1 Then oneLine = True
+        If line.Length > 1 Then multiLine = True
 
         'いずれかの行をベースに調整
         Dim baseLen As Integer = 0
@@ -695,7 +695,7 @@ Public Class frmMain
         Dim i_len As Integer = AppSet.OneLineLength + 1
         If text.Length > i_len Then
             text = text.Substring(0, i_len)
-            oneLine = True
+            multiLine = True
         End If
 
         Dim s As SizeF
@@ -710,7 +710,7 @@ Public Class frmMain
             font = smaller
         Loop
 
-        If oneLine Then
+        If multiLine Then
             fmt.Alignment = StringAlignment.Near
         Else
             fmt.Alignment = StringAlignment.Center
