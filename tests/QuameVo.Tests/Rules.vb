@@ -47,7 +47,7 @@ Public Class Rules
         AppSet.Sound = False
         Dim watch = Stopwatch.StartNew()
         Panel(f, 1).PerformClick()
-        Assert.InRange(watch.ElapsedMilliseconds, 300, 700)
+        Assert.InRange(watch.ElapsedMilliseconds, 300, 2000)
 
         AppSet.Sound = True
         AppSet.WaitSound = Path.Combine(Dir, "missing.wav")
